@@ -13,9 +13,9 @@ Module ModuleApp
 
     ''' <summary>
     ''' Application.StartupPath already ends in a backslash at a drive root, so "C:\" &amp; "\"
-    ''' gives "C:\\", which is collapsed back to "C:\".
+    ''' gives "C:\\", which is collapsed back to "C:\". The separator is the platform's own.
     ''' </summary>
-    Public AppRoot As String = Replace(Application.StartupPath & "\", "\\", "\")
+    Public AppRoot As String = Replace(Application.StartupPath & Path.DirectorySeparatorChar, Path.DirectorySeparatorChar & Path.DirectorySeparatorChar, Path.DirectorySeparatorChar)
     Public AppIniFile As String = AppRoot & "setting.ini"
     Public AppHelpFile As String = AppRoot & "help.txt"
     Public SerialPortIsReciving As Boolean = False

@@ -2,6 +2,10 @@ Public NotInheritable Class SettingBox
 
     Private Sub SettingBox_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Me.Text = "设置"
+        ' Read when shown, not when the default instance is made: AppInit makes it before it
+        ' creates setting.ini.
+        Me.TextBoxVideoWidth.Text = GetIni("VIDEO", "WIDTH", "", "")
+        Me.TextBoxVideoHeight.Text = GetIni("VIDEO", "HEIGHT", "", "")
     End Sub
 
 
@@ -14,8 +18,6 @@ Public NotInheritable Class SettingBox
         InitializeComponent()
 
         ' 在 InitializeComponent() 调用之后添加任何初始化。
-        Me.TextBoxVideoWidth.Text = GetIni("VIDEO", "WIDTH", "", "")
-        Me.TextBoxVideoHeight.Text = GetIni("VIDEO", "HEIGHT", "", "")
 
     End Sub
 
