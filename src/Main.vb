@@ -45,11 +45,12 @@ Public Class Main
         Me.Width = Screen.PrimaryScreen.WorkingArea.Width
         Me.Height = Screen.PrimaryScreen.WorkingArea.Height
 
-        InitSerialPort()
-
         ' The looper must exist before the port can be opened, because DataReceived writes into it
         ' and TimerStatus reads its Length.
+        ' InitSerialPort opens each port to probe it, so it comes after.
         PortDataLooper = New ClassByteLooper(PortDataLooperBuffer)
+
+        InitSerialPort()
 
         PicObj1 = New ClassPictureBoxMatrix(PictureBox1)
         PicObj2 = New ClassPictureBoxMatrix(PictureBox2)
@@ -166,6 +167,7 @@ Public Class Main
             Err.Clear()
             SerialPort.Dispose()
             SerialPort.Close()
+            SerialPortWillClose = False
         End If
 
 
