@@ -4,7 +4,7 @@ Module ModuleLog
 
         ' Opens error.log in append mode in the working directory, so entries build up until a
         ' successful upload empties it.
-        Dim strw As New IO.StreamWriter("error.log", True)
+        Dim strw As New IO.StreamWriter(AppLogFile, True)
         strw.WriteLine(Now & " " & noticeMsg & " " & exc.Message & vbNewLine & exc.StackTrace & vbNewLine)
         strw.Flush()
         strw.Close()
@@ -22,18 +22,18 @@ Module ModuleLog
 
     Sub UploadErrorLog()
 
-        If (IO.File.Exists("error.log")) Then
+        If (IO.File.Exists(AppLogFile)) Then
 
             Try
 
-                Dim obj As New ClassHttpPost("http://www.carsite.example/api.php?lo=app_eSmartCameraCar_upload_log")
-                obj.AddFile("ErorLogFile", "error.log", "")
+                Dim obj As New ClassHttpPost(AppLogUploadURL)
+                obj.AddFile(AppLogUploadFieldName, AppLogFile, "")
                 Dim result As String = obj.Post()
                 If result = "ok" Then
                     MsgBox("日志上传成功")
 
                     '清空日志
-                    Dim strw As New IO.StreamWriter("error.log")
+                    Dim strw As New IO.StreamWriter(AppLogFile)
                     strw.Write("")
                     strw.Flush()
                     strw.Close()

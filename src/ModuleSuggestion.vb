@@ -11,7 +11,7 @@ Module ModuleSuggestion
     Function SuggestionSubmit() As Boolean
         Try
 
-            Dim obj As New ClassHttpPost("http://www.carsite.example/api.php?lo=app_eSmartCameraCar_suggestion_submit")
+            Dim obj As New ClassHttpPost(AppSuggestionSubmitURL)
             ' Fields are read from the default SuggestionBox form instance.
             obj.AddKeyValue("title", SuggestionBox.TextBoxTitle.Text)
             obj.AddKeyValue("content", SuggestionBox.TextBoxContent.Text)

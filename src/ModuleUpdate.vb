@@ -38,7 +38,7 @@ Module ModuleUpdate
             Else
                 Dim result As MsgBoxResult = MsgBox("发现最新版本 " & currentVersion & "，立即打开官网下载？", MsgBoxStyle.YesNo)
                 If result = MsgBoxResult.Yes Then
-                    System.Diagnostics.Process.Start("http://www.carsite.example/project.php?cid=2")
+                    System.Diagnostics.Process.Start(AppVersionUpdateURL)
                 End If
 
             End If
@@ -58,7 +58,7 @@ Module ModuleUpdate
         Dim nowAry As String() = version.Split(".")
 
         '当前版本号
-        Dim currentVersion As String = "1.0"
+        Dim currentVersion As String = AppVersion
         Dim currentVersionAry As String() = currentVersion.Split(".")
 
         ' Parts are compared as numbers, not text: "1.10" beats "1.9", and "2.0" beats the local
@@ -76,7 +76,7 @@ Module ModuleUpdate
     '获取最新版本
     Function GetLatestVersion(Optional isManual = False) As String
 
-        Dim myUri As System.Uri = New System.Uri("http://www.carsite.example/api.php?lo=app_eSmartCameraCar_version")
+        Dim myUri As System.Uri = New System.Uri(AppVersionCheckURL)
         Dim wReq As WebRequest = System.Net.WebRequest.Create(myUri)
         Dim wResp As WebResponse
 
