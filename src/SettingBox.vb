@@ -1,5 +1,8 @@
 Public NotInheritable Class SettingBox
 
+    ''' <summary>
+    ''' Text boxes show the raw stored strings, so a missing key leaves a box empty.
+    ''' </summary>
     Private Sub SettingBox_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Me.Text = "设置"
         ' Read when shown, not when the default instance is made: AppInit makes it before it
@@ -9,9 +12,6 @@ Public NotInheritable Class SettingBox
     End Sub
 
 
-    ''' <summary>
-    ''' Text boxes show the raw stored strings, so a missing key leaves a box empty.
-    ''' </summary>
     Public Sub New()
 
         ' 此调用是设计器所必需的。

@@ -12,15 +12,6 @@ Public Class SerialTests
         Return main
     End Function
 
-    Private Shared Sub WaitFor(condition As Func(Of Boolean))
-        Dim deadline As Date = Now.AddSeconds(5)
-        While Not condition() AndAlso Now < deadline
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        End While
-        Assert.True(condition())
-    End Sub
-
     Private Shared Sub Send(ParamArray chunks()() As Byte)
         Using port As New FileStream("COM1", FileMode.Append)
             For Each chunk In chunks

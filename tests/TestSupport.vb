@@ -14,6 +14,16 @@ Friend Module TestSupport
         Return folder
     End Function
 
+    ' Waits up to 8 s for the condition, handling the window's events meanwhile.
+    Sub WaitFor(condition As Func(Of Boolean))
+        Dim deadline As Date = Now.AddSeconds(8)
+        While Not condition() AndAlso Now < deadline
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+        Assert.True(condition())
+    End Sub
+
     Function StartMain() As Main
         NewFolder()
         Dim form As New Main()

@@ -24,15 +24,6 @@ Public Class WebSiteTests
         WebRequest.DefaultWebProxy = New WebProxy("http://localhost:1")
     End Sub
 
-    Private Shared Sub WaitFor(condition As Func(Of Boolean))
-        Dim deadline As Date = Now.AddSeconds(8)
-        While Not condition() AndAlso Now < deadline
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        End While
-        Assert.True(condition())
-    End Sub
-
     <Fact>
     Sub VersionsCompareAsNumbers()
         Assert.Equal("High High Low Low", String.Join(" ", {"1.10", "2.0", "1.0", "0.9"}.Select(Function(v) VersionCompare(v))))
