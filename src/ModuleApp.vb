@@ -13,7 +13,8 @@ Module ModuleApp
 
     ''' <summary>
     ''' Application.StartupPath already ends in a backslash at a drive root, so "C:\" &amp; "\"
-    ''' gives "C:\\", which is collapsed back to "C:\". The separator is the platform's own.
+    ''' gives "C:\\", which is collapsed back to "C:\".
+    ''' The separator is the platform's own.
     ''' </summary>
     Public AppRoot As String = Replace(Application.StartupPath & Path.DirectorySeparatorChar, Path.DirectorySeparatorChar & Path.DirectorySeparatorChar, Path.DirectorySeparatorChar)
     Public AppIniFile As String = AppRoot & "setting.ini"
