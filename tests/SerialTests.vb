@@ -2,16 +2,6 @@ Public Class SerialTests
     ' Frames of 4 x 2 pixels: the header, then 8 gray bytes row by row.
     Private Shared ReadOnly Header() As Byte = {0, 255, 1, 0}
 
-    ' The working directory holds COM1 as a plain file: bytes appended to it are what the car sends.
-    Private Shared Function StartSmallFrames() As Main
-        NewFolder()
-        File.WriteAllText(AppIniFile, "[VIDEO]" & vbLf & "WIDTH=4" & vbLf & "HEIGHT=2" & vbLf & "MIDDLE=45" & vbLf)
-        File.WriteAllBytes("COM1", {})
-        Dim main As New Main()
-        main.Show()
-        Return main
-    End Function
-
     Private Shared Sub Send(ParamArray chunks()() As Byte)
         Using port As New FileStream("COM1", FileMode.Append)
             For Each chunk In chunks

@@ -11,12 +11,9 @@ Public Class StartTests
 
     <Fact>
     Sub StartReadsExistingSettings()
-        NewFolder()
-        File.WriteAllText(AppIniFile, "[VIDEO]" & vbLf & "WIDTH=8" & vbLf & "HEIGHT=4" & vbLf & "MIDDLE=30" & vbLf)
-        Using main As New Main()
-            main.Show()
-            Assert.Equal({8, 4, 30}, {VideoWidth, VideoHeight, CInt(VideoColorMiddle)})
-            Assert.Equal("30", main.TextBoxColorMiddle.Text)
+        Using main As Main = StartSmallFrames()
+            Assert.Equal({4, 2, 45}, {VideoWidth, VideoHeight, CInt(VideoColorMiddle)})
+            Assert.Equal("45", main.TextBoxColorMiddle.Text)
         End Using
     End Sub
 

@@ -30,6 +30,17 @@ Friend Module TestSupport
         form.Show()
         Return form
     End Function
+
+    ' The main window on 4 x 2 frames, threshold 45, with COM1 in the working directory as a plain
+    ' file: bytes appended to it are what the car sends.
+    Function StartSmallFrames() As Main
+        NewFolder()
+        File.WriteAllText(AppIniFile, "[VIDEO]" & vbLf & "WIDTH=4" & vbLf & "HEIGHT=2" & vbLf & "MIDDLE=45" & vbLf)
+        File.WriteAllBytes("COM1", {})
+        Dim main As New Main()
+        main.Show()
+        Return main
+    End Function
 End Module
 
 ''' <summary>
