@@ -86,13 +86,13 @@ Public Class ClassHttpPost
             ' The body is laid out as text parts, then the file bytes if any, then the boundary
             ' tail.
             Dim postDataByteOld As Byte() = objUTF8Encoding.GetBytes(sbPostData.ToString())
-            Dim postDataByteTail As Byte() = objUTF8Encoding.GetBytes(ControlChars.CrLf & "--" & BOUNDARY & ControlChars.CrLf)
+            Dim postDataByteTail As Byte() = objUTF8Encoding.GetBytes(ControlChars.CrLf & "--" & BOUNDARY & "--" & ControlChars.CrLf)
 
             Dim postDataByte As Byte()
             If byteFileContent Is Nothing Then
-                ReDim postDataByte(postDataByteOld.Length + postDataByteTail.Length)
+                ReDim postDataByte(postDataByteOld.Length + postDataByteTail.Length - 1)
             Else
-                ReDim postDataByte(postDataByteOld.Length + byteFileContent.Length + postDataByteTail.Length)
+                ReDim postDataByte(postDataByteOld.Length + byteFileContent.Length + postDataByteTail.Length - 1)
             End If
             System.Buffer.BlockCopy(postDataByteOld, 0, postDataByte, 0, postDataByteOld.Length)
             If byteFileContent Is Nothing Then

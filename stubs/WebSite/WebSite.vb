@@ -56,7 +56,11 @@ Public Module Program
         Using reader As New StreamReader(request.InputStream, Latin1)
             body = vbCrLf & reader.ReadToEnd()
         End Using
-        For Each part As String In body.Split({vbCrLf & "--" & boundary.Groups(1).Value}, StringSplitOptions.None)
+        ' As a strict server does, a body without the closing delimiter gives no fields; what
+        ' follows that delimiter is ignored.
+        Dim closing As Integer = body.IndexOf(vbCrLf & "--" & boundary.Groups(1).Value & "--")
+        If closing < 0 Then Return form
+        For Each part As String In body.Substring(0, closing).Split({vbCrLf & "--" & boundary.Groups(1).Value}, StringSplitOptions.None)
             Dim headEnd As Integer = part.IndexOf(vbCrLf & vbCrLf)
             If headEnd < 0 Then Continue For
             Dim head As String = part.Substring(0, headEnd)
