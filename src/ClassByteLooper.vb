@@ -30,9 +30,7 @@ Public Class ClassByteLooper
 
         '初始化下面这两个变量为0
         ReadPos = 0      '读取指针,默认为0,有数据才读取，尽量读取所有数据,主程序必须用一个空循环不停的读取
-        ' With WritePos starting one ahead, a new buffer reports Length 1, and the first Read
-        ' returns the 0 stored at index 0.
-        WritePos = 1     '写指针始终读指针前面一个，如果没有任何数据,缓冲区读指针与写指针相同
+        WritePos = 0     '如果没有任何数据,缓冲区读指针与写指针相同
 
         For i As ULong = 0 To CULng(BufferSize - 1) '把所有缓冲初始化为255，因为255为串口发送的结束标识
             Data(i) = 255

@@ -66,8 +66,8 @@ Public Class SerialTests
         Try
             Using main As Main = StartSmallFrames()
                 main.ButtonTriggerSerialPort.PerformClick()
-                Send(New Byte(178) {})
-                ' 179 bytes behind the one a new looper starts with: 180 of 200.
+                Send(New Byte(179) {})
+                ' 180 of 200.
                 WaitFor(Function() main.LabelSerialPortBuffer.Text = "90%")
                 Assert.Equal(180UL, PortDataLooper.Length)
                 Assert.Equal(Color.Red, main.LabelSerialPortBuffer.BackColor)
@@ -88,14 +88,14 @@ Public Class SerialTests
             SerialPortIsReciving = False
             Assert.Equal("打开", main.ButtonTriggerSerialPort.Text)
             Send(New Byte(99) {})
-            WaitFor(Function() PortDataLooper.Length = 101)
+            WaitFor(Function() PortDataLooper.Length = 100)
             File.WriteAllBytes("COM1", {})
             main.ButtonTriggerSerialPort.PerformClick()
             Assert.Empty(boxes.Texts)
             Send(New Byte(99) {})
-            WaitFor(Function() PortDataLooper.Length = 201)
+            WaitFor(Function() PortDataLooper.Length = 200)
             Send(New Byte(99) {})
-            WaitFor(Function() PortDataLooper.Length = 301)
+            WaitFor(Function() PortDataLooper.Length = 300)
             main.ButtonTriggerSerialPort.PerformClick()
         End Using
     End Sub
@@ -160,9 +160,7 @@ Public Class SerialTests
     <Fact>
     Sub LooperLengthWrapsAroundAndAFullLooperDropsBytes()
         Dim looper As New ClassByteLooper(8)
-        ' A new looper holds one 0.
-        Assert.Equal(1UL, looper.Length)
-        Assert.Equal(0, looper.Read())
+        Assert.Equal(0UL, looper.Length)
         ' Eight slots hold at most seven bytes: the eighth is dropped.
         looper.WriteBlock({1, 2, 3, 4, 5, 6, 7, 8})
         Assert.Equal(7UL, looper.Length)
