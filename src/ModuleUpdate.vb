@@ -82,8 +82,9 @@ Module ModuleUpdate
 
         Try
             wResp = wReq.GetResponse()
-            Dim respStream As IO.StreamReader = New IO.StreamReader(wResp.GetResponseStream())
-            Return respStream.ReadToEnd()
+            Using respStream As IO.StreamReader = New IO.StreamReader(wResp.GetResponseStream())
+                Return respStream.ReadToEnd()
+            End Using
 
         Catch ex As Exception
 
