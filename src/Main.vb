@@ -130,14 +130,17 @@ Public Class Main
             Else
                 UnLockSerialPortBar()
                 ' A DataReceived handler may still be reading, so closing is deferred: the flag
-                ' makes that handler close the port after it has buffered its data.
-                If SerialPortIsReciving Then
-                    SerialPortWillClose = True
-                Else
-                    Err.Clear()
-                    .Dispose()
-                    .Close()
-                End If
+                ' makes that handler close the port after it has buffered its data. The lock keeps
+                ' the handler from clearing its flag between this test and the request.
+                SyncLock SerialPort
+                    If SerialPortIsReciving Then
+                        SerialPortWillClose = True
+                    Else
+                        Err.Clear()
+                        .Dispose()
+                        .Close()
+                    End If
+                End SyncLock
             End If
 
         End With
@@ -155,7 +158,8 @@ Public Class Main
 
         Dim ReciveData(0 To ReciveLength - 1) As Byte
 
-        SerialPort.Read(ReciveData, 0, ReciveLength)
+        ReciveLength = SerialPort.Read(ReciveData, 0, ReciveLength)
+        ReDim Preserve ReciveData(0 To ReciveLength - 1)
 
 
         PortDataLooper.WriteBlock(ReciveData)
@@ -163,15 +167,17 @@ Public Class Main
 
         ' A close requested from the button is done here, on the receiving thread, only after this
         ' block is in the looper.
-        If SerialPortWillClose Then
-            Err.Clear()
-            SerialPort.Dispose()
-            SerialPort.Close()
-            SerialPortWillClose = False
-        End If
+        SyncLock SerialPort
+            If SerialPortWillClose Then
+                Err.Clear()
+                SerialPort.Dispose()
+                SerialPort.Close()
+                SerialPortWillClose = False
+            End If
 
 
-        SerialPortIsReciving = False
+            SerialPortIsReciving = False
+        End SyncLock
 
     End Sub
 
