@@ -58,9 +58,10 @@ Public Module Program
         End Using
         ' As a strict server does, a body without the closing delimiter gives no fields; what
         ' follows that delimiter is ignored.
-        Dim closing As Integer = body.IndexOf(vbCrLf & "--" & boundary.Groups(1).Value & "--")
+        Dim delimiter As String = vbCrLf & "--" & boundary.Groups(1).Value
+        Dim closing As Integer = body.IndexOf(delimiter & "--")
         If closing < 0 Then Return form
-        For Each part As String In body.Substring(0, closing).Split({vbCrLf & "--" & boundary.Groups(1).Value}, StringSplitOptions.None)
+        For Each part As String In body.Substring(0, closing).Split({delimiter}, StringSplitOptions.None)
             Dim headEnd As Integer = part.IndexOf(vbCrLf & vbCrLf)
             If headEnd < 0 Then Continue For
             Dim head As String = part.Substring(0, headEnd)
