@@ -33,10 +33,7 @@ Public NotInheritable Class HelpBox
         CheckVersion(True)
     End Sub
 
-    ''' <summary>
-    ''' Despite its name, this is the handler wired to ButtonClose.
-    ''' </summary>
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonClose.Click
+    Private Sub ButtonClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonClose.Click
         Me.Close()
     End Sub
 
