@@ -24,10 +24,10 @@ Module ModuleIni
     End Function
 
     ' 写入ini文件相应节中的键的数据
-    Public Function WriteIni(ByVal section As String, ByVal key As String, ByVal lpDefault As String, Optional ByVal iniFilePath As String = "") As Long
+    Public Function WriteIni(ByVal section As String, ByVal key As String, ByVal value As String, Optional ByVal iniFilePath As String = "") As Long
         ' An empty path writes to the application's own setting.ini.
         If iniFilePath = "" Then iniFilePath = AppIniFile
-        Return WritePrivateProfileString(section, key, lpDefault, iniFilePath)
+        Return WritePrivateProfileString(section, key, value, iniFilePath)
     End Function
 
 End Module
