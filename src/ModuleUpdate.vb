@@ -13,10 +13,9 @@ Module ModuleUpdate
     '获取并显示结果
     Sub CheckVersion(Optional isManual = False)
 
-        ' This holds the server's version. An empty string means the request failed, and any
-        ' message has already been shown.
-        Dim currentVersion As String = GetLatestVersion(isManual)
-        If currentVersion = "" Then
+        ' An empty string means the request failed, and any message has already been shown.
+        Dim latestVersion As String = GetLatestVersion(isManual)
+        If latestVersion = "" Then
             Return
         End If
 
@@ -24,19 +23,19 @@ Module ModuleUpdate
         ' check, because its CInt calls throw on other input.
         Dim re As Regex = New Regex("^(\d+)\.(\d+)$")
         Dim mc As MatchCollection
-        mc = re.Matches(currentVersion)
+        mc = re.Matches(latestVersion)
 
         If mc.Count = 1 Then
 
             ' Low also covers equal versions, so a server reply of "1.0" counts as up to date.
-            If VersionCompare(currentVersion) = VersionCompareResult.Low Then
+            If VersionCompare(latestVersion) = VersionCompareResult.Low Then
 
                 If isManual Then
                     MsgBox("当前使用为最新版本")
                 End If
 
             Else
-                Dim result As MsgBoxResult = MsgBox("发现最新版本 " & currentVersion & "，立即打开官网下载？", MsgBoxStyle.YesNo)
+                Dim result As MsgBoxResult = MsgBox("发现最新版本 " & latestVersion & "，立即打开官网下载？", MsgBoxStyle.YesNo)
                 If result = MsgBoxResult.Yes Then
                     System.Diagnostics.Process.Start(AppVersionUpdateURL)
                 End If
@@ -55,17 +54,16 @@ Module ModuleUpdate
     Function VersionCompare(version As String) As VersionCompareResult
 
         '服务器版本号
-        Dim nowAry As String() = version.Split(".")
+        Dim latestVersionAry As String() = version.Split(".")
 
         '当前版本号
-        Dim currentVersion As String = AppVersion
-        Dim currentVersionAry As String() = currentVersion.Split(".")
+        Dim currentVersionAry As String() = AppVersion.Split(".")
 
         ' Parts are compared as numbers, not text: "1.10" beats "1.9", and "2.0" beats the local
         ' "1.0".
-        If CInt(nowAry(0)) > CInt(currentVersionAry(0)) Then
+        If CInt(latestVersionAry(0)) > CInt(currentVersionAry(0)) Then
             Return VersionCompareResult.High
-        ElseIf CInt(nowAry(0)) = CInt(currentVersionAry(0)) And CInt(nowAry(1)) > CInt(currentVersionAry(1)) Then
+        ElseIf CInt(latestVersionAry(0)) = CInt(currentVersionAry(0)) And CInt(latestVersionAry(1)) > CInt(currentVersionAry(1)) Then
             Return VersionCompareResult.High
         Else
             Return VersionCompareResult.Low
@@ -76,8 +74,7 @@ Module ModuleUpdate
     '获取最新版本
     Function GetLatestVersion(Optional isManual = False) As String
 
-        Dim myUri As System.Uri = New System.Uri(AppVersionCheckURL)
-        Dim wReq As WebRequest = System.Net.WebRequest.Create(myUri)
+        Dim wReq As WebRequest = System.Net.WebRequest.Create(AppVersionCheckURL)
         Dim wResp As WebResponse
 
         Try
