@@ -85,44 +85,44 @@ Public Class ClassHttpPost
             Dim objUTF8Encoding As New System.Text.UTF8Encoding()
             ' The body is laid out as text parts, then the file bytes if any, then the boundary
             ' tail.
-            Dim postDataByteOld As Byte() = objUTF8Encoding.GetBytes(sbPostData.ToString())
+            Dim postDataByteHead As Byte() = objUTF8Encoding.GetBytes(sbPostData.ToString())
             Dim postDataByteTail As Byte() = objUTF8Encoding.GetBytes(ControlChars.CrLf & "--" & BOUNDARY & "--" & ControlChars.CrLf)
 
             Dim postDataByte As Byte()
             If byteFileContent Is Nothing Then
-                ReDim postDataByte(postDataByteOld.Length + postDataByteTail.Length - 1)
+                ReDim postDataByte(postDataByteHead.Length + postDataByteTail.Length - 1)
             Else
-                ReDim postDataByte(postDataByteOld.Length + byteFileContent.Length + postDataByteTail.Length - 1)
+                ReDim postDataByte(postDataByteHead.Length + byteFileContent.Length + postDataByteTail.Length - 1)
             End If
-            System.Buffer.BlockCopy(postDataByteOld, 0, postDataByte, 0, postDataByteOld.Length)
+            System.Buffer.BlockCopy(postDataByteHead, 0, postDataByte, 0, postDataByteHead.Length)
             If byteFileContent Is Nothing Then
-                System.Buffer.BlockCopy(postDataByteTail, 0, postDataByte, postDataByteOld.Length, postDataByteTail.Length)
+                System.Buffer.BlockCopy(postDataByteTail, 0, postDataByte, postDataByteHead.Length, postDataByteTail.Length)
             Else
-                System.Buffer.BlockCopy(byteFileContent, 0, postDataByte, postDataByteOld.Length, byteFileContent.Length)
-                System.Buffer.BlockCopy(postDataByteTail, 0, postDataByte, postDataByteOld.Length + byteFileContent.Length, postDataByteTail.Length)
+                System.Buffer.BlockCopy(byteFileContent, 0, postDataByte, postDataByteHead.Length, byteFileContent.Length)
+                System.Buffer.BlockCopy(postDataByteTail, 0, postDataByte, postDataByteHead.Length + byteFileContent.Length, postDataByteTail.Length)
             End If
 
             ' This must equal the total number of bytes written below.
             objHTTPRequest.ContentLength = postDataByte.Length
             Dim requestStream As Stream = objHTTPRequest.GetRequestStream()
 
-            Dim startocl As Integer '本次写入的起始位置
+            Dim writeStart As Integer '本次写入的起始位置
             Dim blockLen As Integer '本次写入的长度
-            Dim rp As Integer '每次传输的内容块大小
-            Dim readcountbl As Integer '已写入的总长度
-            readcountbl = 0
+            Dim chunkSize As Integer '每次传输的内容块大小
+            Dim writtenLength As Integer '已写入的总长度
+            writtenLength = 0
             ' Chunks are at least 50 KB, or one hundredth of the body when that is larger: a
             ' 10,000,000-byte body goes out in 100,000-byte chunks.
-            rp = Math.Max(postDataByte.Length / 100, 50 * 1024)
+            chunkSize = Math.Max(postDataByte.Length / 100, 50 * 1024)
 
             '分块写入
-            While startocl < postDataByte.Length
-                ' Min shortens the last chunk, after which startocl passes the end and the loop
+            While writeStart < postDataByte.Length
+                ' Min shortens the last chunk, after which writeStart passes the end and the loop
                 ' stops.
-                blockLen = Math.Min(rp, postDataByte.Length - startocl)
-                readcountbl = readcountbl + blockLen '更新已写长度
-                requestStream.Write(postDataByte, startocl, blockLen)
-                startocl = startocl + rp
+                blockLen = Math.Min(chunkSize, postDataByte.Length - writeStart)
+                writtenLength = writtenLength + blockLen '更新已写长度
+                requestStream.Write(postDataByte, writeStart, blockLen)
+                writeStart = writeStart + chunkSize
             End While
 
             requestStream.Close()
@@ -142,7 +142,6 @@ Public Class ClassHttpPost
             ' failed post. An HttpWebRequest sends only once, so use a new instance for each post.
             WriteErrorLog("POST请求失败", ex)
         End Try
-        ReturnString = ""
-        Return ReturnString
+        Return ""
     End Function
 End Class
