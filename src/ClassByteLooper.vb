@@ -32,7 +32,7 @@ Public Class ClassByteLooper
         ReadPos = 0      '读取指针,默认为0,有数据才读取，尽量读取所有数据,主程序必须用一个空循环不停的读取
         WritePos = 0     '如果没有任何数据,缓冲区读指针与写指针相同
 
-        For i As ULong = 0 To CULng(BufferSize - 1) '把所有缓冲初始化为255，因为255为串口发送的结束标识
+        For i As ULong = 0 To BufferSize - 1 '把所有缓冲初始化为255，因为255为串口发送的结束标识
             Data(i) = 255
         Next
         Data(ReadPos) = 0 '把第一个字节清0，即读指针指针为0
@@ -79,15 +79,15 @@ Public Class ClassByteLooper
     ''' <remarks></remarks>
     Sub WriteBlock(ByRef c() As Byte)
         Dim d As Long
-        For i As Long = 0 To CLng(c.Length) - 1
-            d = CLng((WritePos + 1) Mod BufferSize)
+        For i As Long = 0 To c.Length - 1
+            d = (WritePos + 1) Mod BufferSize
             ' Once the buffer is full, the rest of the block is dropped and the caller is not
             ' told.
             If d = ReadPos Then '追上读指针了，不继续写了
                 Exit Sub
             Else
                 Data(WritePos) = c(i)
-                WritePos = CULng(d)
+                WritePos = d
             End If
         Next
     End Sub
