@@ -76,7 +76,7 @@ NEXTDATA:
                                 DataProcessing = PROCESS_WAIT
                             End If
                         Case Else
-                            Dim testStr2 As Byte = PortDataLooper.Read()
+                            PortDataLooper.Read()
                     End Select
                 Next
             End If
