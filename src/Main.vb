@@ -39,7 +39,7 @@ Public Class Main
     End Sub
 
     Private Sub Main_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.Text = "eSmartCameraCar V1.0"
+        Me.Text = AppName & " V" & AppVersion
         Me.Left = 0
         Me.Top = 0
         Me.Width = Screen.PrimaryScreen.WorkingArea.Width
